@@ -120,8 +120,9 @@ Class TLLIntegration
 
     Public Shared Sub SaveRemainingMessages(reduceno As Integer)
         ' The new count is the current count minus reduceno. For example, 47 remaining and
-        ' reduceno 3 gives 44, and anything below zero is clamped to 0.
-        Dim remaining As Integer = GetRemainingMessages() - reduceno
+        ' reduceno 3 gives 44, and anything below zero is clamped to 0. The sentinel skips the read,
+        ' since reading a count over 50 saves the sentinel again.
+        Dim remaining As Integer = If(reduceno = 9999, 0, GetRemainingMessages() - reduceno)
         ' The value 9999 is a sentinel meaning "force zero" whatever the current count is.
         If reduceno = 9999 Then remaining = 0 'corrupted license file/registry - prevents deleting these entries to get more trials
         If remaining < 0 Then remaining = 0

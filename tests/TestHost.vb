@@ -35,6 +35,9 @@ Module TestHost
 
     ''' <summary>Loads the mailbox and the add-in as the host does, and waits for the folder cache.</summary>
     Function StartAddIn(root As String) As Ribbon1
+        For Each leftOpen In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToArray()
+            leftOpen.Close()
+        Next
         Application.LoadMailbox(root)
         Dim addIn As New ThisAddIn(New Microsoft.Office.Tools.Outlook.Factory())
         addIn.OnStartup()
@@ -69,10 +72,13 @@ Module TestHost
         End While
     End Sub
 
-    Function OpenForm(Of T As Form)() As T
+    ''' <summary>Runs the action and returns the window of that type that it opens.</summary>
+    Function OpenedBy(Of T As Form)(action As Action) As T
+        Dim before = System.Windows.Forms.Application.OpenForms.OfType(Of T)().ToArray()
+        action()
         Dim found As T = Nothing
         PumpUntil(Function()
-                      found = System.Windows.Forms.Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                      found = System.Windows.Forms.Application.OpenForms.OfType(Of T)().Except(before).FirstOrDefault()
                       Return found IsNot Nothing
                   End Function)
         Return found

@@ -12,6 +12,7 @@ Public Class HostWindow
     Private ReadOnly shownGroups As New Dictionary(Of GroupBox, RibbonGroup)
     Private ReadOnly shownButtons As New Dictionary(Of Button, RibbonButton)
     Private WithEvents tmrRibbon As New Timer With {.Interval = 250}
+    Private dialogWasOpen As Boolean
 
     Public Sub New(ribbon As RibbonBase)
         Me.ribbon = ribbon
@@ -42,8 +43,14 @@ Public Class HostWindow
         ShowRibbon()
     End Sub
 
-    ''' <summary>The add-in changes its ribbon from other threads too, so the window follows it on a timer.</summary>
+    ''' <summary>
+    ''' The add-in changes its ribbon from other threads too, so the window follows it on a timer.
+    ''' When the last dialog closes, this window is active again and reads the mails anew.
+    ''' </summary>
     Private Sub ShowRibbon() Handles tmrRibbon.Tick
+        Dim dialogOpen = Application.OpenForms.Count > 1
+        If dialogWasOpen AndAlso Not dialogOpen Then ListMails()
+        dialogWasOpen = dialogOpen
         For Each pair In shownButtons
             pair.Key.Text = pair.Value.Label
             pair.Key.Visible = pair.Value.Visible
@@ -63,7 +70,7 @@ Public Class HostWindow
     End Sub
 
     ''' <summary>A dialog may have moved mails, so the list is read again when the window comes back.</summary>
-    Private Sub ListMails() Handles Me.Activated
+    Private Sub ListMails()
         mails.BeginUpdate()
         mails.Items.Clear()
         For Each store As Outlook.MAPIFolder In New Outlook.Application().GetNamespace("mapi").Folders

@@ -109,12 +109,27 @@ Module TestHost
     End Function
 
     ''' <summary>Answers the next message box with the button of that text and returns the box's text.</summary>
-    Function AnswerMessageBox(buttonText As String) As Task(Of String)
-        Return WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+    Function AnswerMessageBox(buttonText As String, Optional textStart As String = "") As Task(Of String)
+        Return WhenShown(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso MessageText(f).StartsWith(textStart) AndAlso
+                                     f.Controls.OfType(Of Button)().Any(Function(b) b.Text.Replace("&", "") = buttonText),
                          Function(f)
-                             Dim text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                             Dim text = MessageText(f)
                              f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
                              Return text
+                         End Function)
+    End Function
+
+    Private Function MessageText(box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+    End Function
+
+    ''' <summary>Answers the next input box with the text.</summary>
+    Function AnswerInputBox(answer As String) As Task(Of String)
+        Return WhenShown(Function(f) f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox)().Any(),
+                         Function(f)
+                             f.Controls.OfType(Of TextBox)().Single().Text = answer
+                             f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                             Return answer
                          End Function)
     End Function
 

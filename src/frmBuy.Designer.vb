@@ -60,9 +60,9 @@ Partial Class frmBuy
         '
         Me.btnClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.btnClose.Location = New System.Drawing.Point(425, 170)
+        Me.btnClose.Location = New System.Drawing.Point(425, 162)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(147, 37)
+        Me.btnClose.Size = New System.Drawing.Size(147, 45)
         Me.btnClose.TabIndex = 3
         Me.btnClose.Text = "Zavřít"
         Me.btnClose.UseVisualStyleBackColor = True

@@ -231,7 +231,7 @@ Partial Class frmCleanMailbox
         Me.btnFilterFolders.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnFilterFolders.Location = New System.Drawing.Point(926, 90)
         Me.btnFilterFolders.Name = "btnFilterFolders"
-        Me.btnFilterFolders.Size = New System.Drawing.Size(147, 28)
+        Me.btnFilterFolders.Size = New System.Drawing.Size(147, 34)
         Me.btnFilterFolders.TabIndex = 6
         Me.btnFilterFolders.Text = "Filter list"
         Me.btnFilterFolders.UseVisualStyleBackColor = True

@@ -112,7 +112,7 @@ Partial Class frmFolderAssign
         Me.Button1.Enabled = False
         Me.Button1.Location = New System.Drawing.Point(1030, 27)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(147, 37)
+        Me.Button1.Size = New System.Drawing.Size(147, 45)
         Me.Button1.TabIndex = 4
         Me.Button1.Text = "Zatřídit zprávu"
         Me.Button1.UseVisualStyleBackColor = True

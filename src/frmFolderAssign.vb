@@ -127,10 +127,10 @@ Public Class frmFolderAssign
     End Sub
     Private Sub ResetListViewItems()
         ' ItemsBackup keeps the order of FolderCache.ListViewItems. AssignMessages relies on that
-        ' order to map an item index to FolderCache.FolderList. The items are cloned, because the
-        ' cached ones may still belong to the list of a dialog opened before.
+        ' order to map an item index to FolderCache.FolderList. Each dialog gets items of its own,
+        ' because the cached ones may already belong to the list of another dialog.
         Dim arrNewItems() As ListViewItem = FolderCache.ListViewItems.ToArray
-        If Not arrNewItems Is Nothing AndAlso arrNewItems.Length > 0 Then lv1.Items.AddRange(arrNewItems.Select(Function(itm) CType(itm.Clone, ListViewItem)).ToArray)
+        If Not arrNewItems Is Nothing AndAlso arrNewItems.Length > 0 Then lv1.Items.AddRange(arrNewItems.Select(Function(itm) New ListViewItem(itm.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(subItem) subItem.Text).ToArray)).ToArray)
         lv1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
         For Each itm As ListViewItem In lv1.Items
             ItemsBackup.Add(itm)

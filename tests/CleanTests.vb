@@ -8,6 +8,13 @@ Public Class CleanTests
         Return dialog
     End Function
 
+    ''' <summary>Picks a new, empty export folder, ending in a backslash as "Select folder" gives it.</summary>
+    Private Shared Function ExportTo(dialog As frmCleanMailbox) As String
+        Dim exportDir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        dialog.txtPath.Text = exportDir & "\"
+        Return exportDir
+    End Function
+
     ''' <summary>Clicks Clean, confirms it and returns the summary shown at the end.</summary>
     Private Shared Function Clean(dialog As frmCleanMailbox) As String
         Dim confirm = AnswerMessageBox("Yes")
@@ -22,8 +29,7 @@ Public Class CleanTests
     <Fact>
     Sub ExportAndDeleteSavesEachMailReceivedBeforeTheDateAndRemovesItFromTheMailbox()
         Dim dialog = OpenCleanDialog()
-        Dim exportDir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
-        dialog.txtPath.Text = exportDir & "\"
+        Dim exportDir = ExportTo(dialog)
 
         Assert.Equal("Cleaning finished." & vbCrLf & "Processed: 3" & vbCrLf & "Skipped (newer): 2" & vbCrLf & "Errors: 0" & vbCrLf & "Not e-mails: 0", Clean(dialog))
 
@@ -72,8 +78,7 @@ Public Class CleanTests
     <Fact>
     Sub ClosingWhileCleaningRunsAsksWhetherToStop()
         Dim dialog = OpenCleanDialog()
-        Dim exportDir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
-        dialog.txtPath.Text = exportDir & "\"
+        Dim exportDir = ExportTo(dialog)
         ' The first export waits on a pipe until the test reads it, so the cleaning is still running.
         Dim pipe = Path.Combine(exportDir, "1_Old two.msg")
         Diagnostics.Process.Start("mkfifo", """" & pipe & """").WaitForExit()

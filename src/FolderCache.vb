@@ -269,8 +269,8 @@ Friend Class FolderCache
     End Function
 
     Public Shared Function GetFilteredFolderList(search As String) As List(Of FolderCacheItem)
-        ' Only the path is lowered, so the search text must already be lowercase to match.
-        Dim query = From lvitem As FolderCacheItem In FolderList Where lvitem.FolderPath.ToLower.Contains(search)
+        ' Both the path and the search text are lowered, so the match ignores case.
+        Dim query = From lvitem As FolderCacheItem In FolderList Where lvitem.FolderPath.ToLower.Contains(search.ToLower)
         Return query.ToList
     End Function
 

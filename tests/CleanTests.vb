@@ -47,7 +47,7 @@ Public Class CleanTests
         dialog.rbJustDelete.Checked = True
         dialog.rbAllEmails.Checked = True
         dialog.rbSelectedMailboxFolder.Checked = True
-        Dim filter = AnswerInputBox("arch")
+        Dim filter = AnswerInputBox("Arch")
         dialog.btnFilterFolders.PerformClick()
         Await(filter)
         Assert.Equal(1, dialog.cmbMailboxFolder.Items.Count)

@@ -12,7 +12,6 @@ Public Class frmBuy
     End Sub
 
     Private Sub lnkShop_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkShop.LinkClicked
-        TLLIntegration.tlli.AsyncSendUsageInfo("BuyForm.OpenShop")
         Process.Start(lnkShop.Text)
     End Sub
 End Class

@@ -130,11 +130,10 @@ Public Class AssignTests
         AddHandler FolderCache.CacheUpdateProgress, record
 
         ClickOn(dialog.Label4)
-        PumpUntil(Function() dialog.lv1.Items.Count = 12 AndAlso dialog.Label4.Enabled)
+        PumpUntil(Function() dialog.lv1.Items.Count = 12 AndAlso dialog.Label4.Enabled AndAlso dialog.Label4.Text = "Refresh folder list")
         RemoveHandler FolderCache.CacheUpdateProgress, record
 
         Assert.Equal({"Refreshing folders: 10"}, progress)
-        Assert.Equal("Refresh folder list", dialog.Label4.Text)
         Assert.Equal("Total folders: 12", dialog.Label3.Text)
         dialog.Close()
     End Sub

@@ -42,7 +42,7 @@ Module TestHost
         Dim addIn As New ThisAddIn(New Microsoft.Office.Tools.Outlook.Factory())
         addIn.OnStartup()
         Dim prefix = "\\" & StoreName(root) & "\"
-        PumpUntil(Function() Not FolderCache.BuildInProgress AndAlso FolderCache.FolderList.Any(Function(f) f.FolderPath.StartsWith(prefix)))
+        PumpUntil(Function() Not FolderCache.BuildInProgress AndAlso FolderCache.FolderList.ToArray().Any(Function(f) f.FolderPath.StartsWith(prefix)))
         SearchHistory.Load()
         Dim ribbon As New Ribbon1()
         ribbon.OnLoad()

@@ -27,7 +27,7 @@ Public Class AssignTests
         Assert.Equal("Assign messages", dialog.Button1.Text)
 
         Search(dialog, "alpha", 1)
-        If copy Then dialog.RadioButton2.Checked = True
+        If copy Then dialog.RadioButton2.Checked = True Else dialog.RadioButton1.Checked = True
         dialog.Button1.PerformClick()
         PumpUntil(Function() dialog.IsDisposed)
 

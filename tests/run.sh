@@ -4,5 +4,6 @@
 set -e
 cd "$(dirname "$0")/.."
 dotnet build tests/OutlookFolderSearch.Tests.vbproj -nologo -v q
-runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+packages=$(dotnet nuget locals global-packages --list | sed -n 's/^global-packages: //p')
+runner=${packages%/}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 HOME=$(mktemp -d) LANG=C.UTF-8 MONO_IOMAP=all xvfb-run -a mono "$runner" tests/bin/Debug/net48/OutlookFolderSearch.Tests.dll "$@"

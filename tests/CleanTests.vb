@@ -15,6 +15,13 @@ Public Class CleanTests
         Return exportDir
     End Function
 
+    ''' <summary>Clicks "Filter list" and answers its prompt with the text.</summary>
+    Private Shared Sub FilterFolders(dialog As frmCleanMailbox, text As String)
+        Dim filter = AnswerInputBox(text)
+        dialog.btnFilterFolders.PerformClick()
+        Await(filter)
+    End Sub
+
     ''' <summary>Clicks Clean, confirms it and returns the summary shown at the end.</summary>
     Private Shared Function Clean(dialog As frmCleanMailbox) As String
         Dim confirm = AnswerMessageBox("Yes")
@@ -47,9 +54,7 @@ Public Class CleanTests
         dialog.rbJustDelete.Checked = True
         dialog.rbAllEmails.Checked = True
         dialog.rbSelectedMailboxFolder.Checked = True
-        Dim filter = AnswerInputBox("Arch")
-        dialog.btnFilterFolders.PerformClick()
-        Await(filter)
+        FilterFolders(dialog, "Arch")
         Assert.Equal(1, dialog.cmbMailboxFolder.Items.Count)
 
         Assert.StartsWith("Cleaning finished." & vbCrLf & "Processed: 2" & vbCrLf & "Skipped (newer): 0", Clean(dialog))
@@ -66,9 +71,7 @@ Public Class CleanTests
 
         dialog.rbJustDelete.Checked = True
         dialog.rbSelectedMailboxFolder.Checked = True
-        Dim filter = AnswerInputBox("no such folder")
-        dialog.btnFilterFolders.PerformClick()
-        Await(filter)
+        FilterFolders(dialog, "no such folder")
         Assert.Equal("Select the mailbox folder to clean.", Clean(dialog))
         Assert.True(dialog.gpbMailboxFolder.Enabled)
         Assert.Equal(2, MailsIn("Inbox").Count)

@@ -97,7 +97,12 @@ Module TestHost
         Return Task.Run(Function()
                             Dim deadline = Now.AddSeconds(30)
                             Do While Now < deadline
-                                Dim shown = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Visible AndAlso f.IsHandleCreated AndAlso match(f))
+                                Dim shown As Form = Nothing
+                                Try
+                                    shown = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Visible AndAlso f.IsHandleCreated AndAlso match(f))
+                                Catch ex As InvalidOperationException
+                                    ' A window was still adding its controls on its own thread; look again.
+                                End Try
                                 If shown IsNot Nothing Then
                                     Thread.Sleep(100)
                                     Return CStr(shown.Invoke(Function() answer(shown)))

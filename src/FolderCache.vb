@@ -66,6 +66,7 @@ Friend Class FolderCache
             BuildInProgress = False
 
         Catch ex As Exception
+            BuildInProgress = False
             MsgBox("BuildFolderCache: " & ex.Message, MsgBoxStyle.OkOnly Or vbCritical, My.Application.Info.ProductName)
         End Try
     End Sub
@@ -213,6 +214,8 @@ Friend Class FolderCache
             UpdateInProgress = False
 
         Catch ex As Exception
+            BuildInProgress = False
+            UpdateInProgress = False
             MsgBox("UpdateFolderCache: " & ex.Message, MsgBoxStyle.OkOnly Or vbCritical, My.Application.Info.ProductName)
         End Try
 
@@ -226,19 +229,23 @@ Friend Class FolderCache
 
     Private Shared Sub RecursiveUpdateFolderList(folder As MAPIFolder)
         For Each fld As MAPIFolder In folder.Folders
-            Dim NewCacheItem As New FolderCacheItem
-            NewCacheItem.EntryID = fld.EntryID
-            NewCacheItem.FolderName = fld.Name
-            NewCacheItem.FolderPath = fld.FullFolderPath
-            NewCacheItem.ParentFolderName = fld.Parent.Name
-            tmpFolderList.Add(NewCacheItem)
-            tmpFolderCount += 1
+            Try
+                Dim NewCacheItem As New FolderCacheItem
+                NewCacheItem.EntryID = fld.EntryID
+                NewCacheItem.FolderName = fld.Name
+                NewCacheItem.FolderPath = fld.FullFolderPath
+                NewCacheItem.ParentFolderName = fld.Parent.Name
+                tmpFolderList.Add(NewCacheItem)
+                tmpFolderCount += 1
 
-            ' Reports progress every 10 folders, at 10, 20, 30 and so on.
-            If tmpFolderCount Mod 10 = 0 Then
-                Dim langFolderCount As New LanguageItem("<count>", CStr(tmpFolderCount))
-                RaiseEvent CacheUpdateProgress(Lng.LngString("FolderCache.Refreshing", langFolderCount))
-            End If
+                ' Reports progress every 10 folders, at 10, 20, 30 and so on.
+                If tmpFolderCount Mod 10 = 0 Then
+                    Dim langFolderCount As New LanguageItem("<count>", CStr(tmpFolderCount))
+                    RaiseEvent CacheUpdateProgress(Lng.LngString("FolderCache.Refreshing", langFolderCount))
+                End If
+            Catch ex As Exception
+
+            End Try
 
             Try
                 ' A failing subtree is skipped so its siblings are still visited.

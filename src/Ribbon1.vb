@@ -76,10 +76,11 @@ Public Class Ribbon1
     ''' </summary>
     Private Sub AssignMails(Optional Prefilter As String = "")
         Dim tApp As New Microsoft.Office.Interop.Outlook.Application
-        ' With nothing selected, only a warning is shown and no form opens.
-        If tApp.ActiveExplorer.Selection.Count > 0 Then
+        ' With no mail selected, only a warning is shown and no form opens. Selected items that
+        ' are not mails, such as meeting requests, are left out.
+        If tApp.ActiveExplorer.Selection.OfType(Of Microsoft.Office.Interop.Outlook.MailItem).Any Then
             Dim tSelectedMails As New List(Of Microsoft.Office.Interop.Outlook.MailItem)
-            For Each tMail As Microsoft.Office.Interop.Outlook.MailItem In tApp.ActiveExplorer.Selection
+            For Each tMail As Microsoft.Office.Interop.Outlook.MailItem In tApp.ActiveExplorer.Selection.OfType(Of Microsoft.Office.Interop.Outlook.MailItem)
                 tSelectedMails.Add(tMail)
             Next
             ' Usage is reported only when mails are selected.

@@ -11,8 +11,8 @@ Public Class frmCleanMailbox
     ''' </summary>
     Private thClean As Thread = New Thread(AddressOf CleanMailbox)
     Private Sub frmCleanMailbox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' CleanMailbox runs on a worker thread and reads and writes controls directly; this
-        ' setting lets it do so without throwing.
+        ' CleanMailbox runs on a worker thread and reads controls directly; this setting lets it
+        ' do so without throwing. It changes them only through Invoke.
         Form.CheckForIllegalCrossThreadCalls = False
         LoadLanguage()
         LoadMailboxFoldersComboBox()
@@ -155,7 +155,7 @@ Public Class frmCleanMailbox
                 ' after End Try, so the form is re-enabled here.
                 If txtPath.Text = "" OrElse Not Directory.Exists(txtPath.Text) Then
                     MsgBox(Lng.LngString("CleanMailbox.SelectExportFolderWarning"), vbExclamation, "OBTANEX Outlook addin")
-                    EnableForm(True)
+                    Invoke(Sub() EnableForm(True))
                     Exit Sub
                 End If
             End If
@@ -176,14 +176,14 @@ Public Class frmCleanMailbox
                 Else
                     MsgBox(Lng.LngString("CleanMailbox.SelectMailboxFolderWarning"), vbExclamation, "OBTANEX Outlook addin")
                     ' Same as above: the Exit Sub skips the normal re-enable, so it is done here.
-                    EnableForm(True)
+                    Invoke(Sub() EnableForm(True))
                     Exit Sub
                 End If
             End If
             'datum na porovnávanie
             olderThanDate = dtpOlderThan.Value
             'update labelu
-            lblProgress.Text = Lng.LngString("CleaningMailbox.CleaningStarting")
+            Invoke(Sub() lblProgress.Text = Lng.LngString("CleaningMailbox.CleaningStarting"))
             'vytvorenie outlook objektov
             Dim outlookApplication As New Application
             ' "mapi" is the only namespace type GetNamespace accepts.
@@ -264,14 +264,14 @@ Public Class frmCleanMailbox
                     objListLang.Add(procFolderLang)
                     objListLang.Add(objItemsCountLang)
                     objListLang.Add(objItemsProcessedLang)
-                    lblProgress.Text = Lng.LngString("CleaningMailbox.CleaningProgress", objListLang)
+                    Invoke(Sub() lblProgress.Text = Lng.LngString("CleaningMailbox.CleaningProgress", objListLang))
                 Next
             Next
             '======================================================================================================
             'spracovanie a presunutie emailov
             '======================================================================================================
             If entryPool.Count > 0 Then
-                lblProgress.Text = Lng.LngString("CleaningMailbox.RemovingFromTrash")
+                Invoke(Sub() lblProgress.Text = Lng.LngString("CleaningMailbox.RemovingFromTrash"))
                 Dim ttl As LanguageItem = New LanguageItem("<total>", entryPool.Count)
                 For c = 0 To entryPool.Count - 1
                     Try
@@ -282,7 +282,7 @@ Public Class frmCleanMailbox
                         Dim langList As List(Of LanguageItem) = New List(Of LanguageItem)
                         langList.Add(ttl)
                         langList.Add(cur)
-                        lblProgress.Text = Lng.LngString("CleaningMailbox.Removing", langList)
+                        Invoke(Sub() lblProgress.Text = Lng.LngString("CleaningMailbox.Removing", langList))
                         Dim entryid As String = entryPool(c)
                         Dim folderid As String = folderPool(c)
                         'načítanie správy do objektu
@@ -303,11 +303,10 @@ Public Class frmCleanMailbox
                             Dim uid As String = Guid.NewGuid().ToString()
                             objMailItem.Subject = uid
 
-                            objMailItem.Move(DeletedFolder)
+                            objMailItem = objMailItem.Move(DeletedFolder)
                             objMailItem.Save()
                             'vymazanie aby sa neduplikovala záloha pri ďalšej zálohe
-                            Dim deletedItemsCount As Integer = DeletedFolder.Items.Count
-                            DeletedFolder.Items.Item(deletedItemsCount).Delete()
+                            objMailItem.Delete()
                         Else
                             objMailItem.Delete()
                         End If
@@ -333,7 +332,7 @@ Public Class frmCleanMailbox
             listFinal.Add(stepSkipped)
             listFinal.Add(stepError)
             listFinal.Add(stepNotMail)
-            lblProgress.Text = ""
+            Invoke(Sub() lblProgress.Text = "")
             MsgBox(Lng.LngString("CleanMailbox.CompleteInfo", listFinal), vbInformation, "OBTANEX Outlook addin")
         Catch ex As Exception
             ' Any failure outside the per-item handlers ends the whole run and shows the exception
@@ -342,8 +341,8 @@ Public Class frmCleanMailbox
             MsgBox(Lng.LngString("CleanMailbox.FatalFailure", stepError), vbCritical, "OBTANEX Outlook addin")
         End Try
         ' Reached after a normal finish or a fatal error, but not after the early exits above.
-        lblProgress.Text = ""
-        EnableForm(True)
+        Invoke(Sub() lblProgress.Text = "")
+        Invoke(Sub() EnableForm(True))
     End Sub
 
     Private Sub frmCleanMailbox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

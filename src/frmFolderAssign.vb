@@ -102,7 +102,6 @@ Public Class frmFolderAssign
         ' a load.
         blnLoadingFolders = True
         EnableControls(False)
-        lv1.BeginUpdate()
         lv1.Items.Clear()
         ItemsBackup.Clear()
 
@@ -129,6 +128,7 @@ Public Class frmFolderAssign
         ' ItemsBackup keeps the order of FolderCache.ListViewItems. AssignMessages relies on that
         ' order to map an item index to FolderCache.FolderList. Each dialog gets items of its own,
         ' because the cached ones may already belong to the list of another dialog.
+        lv1.BeginUpdate()
         Dim arrNewItems() As ListViewItem = FolderCache.ListViewItems.ToArray
         If Not arrNewItems Is Nothing AndAlso arrNewItems.Length > 0 Then lv1.Items.AddRange(arrNewItems.Select(Function(itm) New ListViewItem(itm.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(subItem) subItem.Text).ToArray)).ToArray)
         lv1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)

@@ -41,13 +41,23 @@ Public Class AssignTests
     End Sub
 
     <Fact>
-    Sub WithNothingSelectedTheRibbonWarnsAndOpensNoDialog()
+    Sub WithNoMailSelectedTheRibbonWarnsAndOpensNoDialogAndLeavesOtherItemsOut()
         Dim ribbon = StartAddIn(Mailbox())
+        Dim selection = New Microsoft.Office.Interop.Outlook.Application().ActiveExplorer.Selection
+        ' Stands for an item that is not a mail, such as a meeting request.
+        Dim meetingRequest As New Object
         SelectMails({})
+        selection.Add(meetingRequest)
         Dim warning = AnswerMessageBox("OK")
         ribbon.Button1.PerformClick()
         Assert.Equal("Select at least one e-mail first.", Await(warning))
         Assert.Empty(System.Windows.Forms.Application.OpenForms.OfType(Of frmFolderAssign)())
+
+        SelectMails(MailsIn("Inbox").Take(1))
+        selection.Add(meetingRequest)
+        Dim dialog = OpenAssignDialog(ribbon, ribbon.Button1)
+        Assert.Equal("Assign message ""Invoice"" to folder", dialog.Text)
+        dialog.Close()
     End Sub
 
     <Fact>

@@ -13,11 +13,16 @@ Namespace Microsoft.Office.Interop.Outlook
         Public ReadOnly Property ReceivedTime As Date
         Public Property Parent As MAPIFolder
 
+        ''' <summary>
+        ''' As in Outlook, the mail in the destination is a new item, which this returns; this one is
+        ''' then gone and can't be saved or moved again.
+        ''' </summary>
         Public Function Move(destination As MAPIFolder) As MailItem
-            Parent.Items.Remove(Me)
-            destination.Items.Add(Me)
-            Parent = destination
-            Return Me
+            Dim moved As New MailItem(Subject, Body, ReceivedTime)
+            Gone()
+            destination.Items.Add(moved)
+            moved.Parent = destination
+            Return moved
         End Function
 
         ''' <summary>A copy with its own EntryID, in the same folder.</summary>
@@ -35,17 +40,24 @@ Namespace Microsoft.Office.Interop.Outlook
 
         ''' <summary>The mailbox lives in memory, so a saved change is already in place.</summary>
         Public Sub Save()
+            If Parent Is Nothing Then Gone()
         End Sub
 
         ''' <summary>Outlook's rule: a mail in Deleted Items is gone; elsewhere it moves to Deleted Items.</summary>
         Public Sub Delete()
             Dim deleted = New Application().GetNamespace("mapi").GetDefaultFolder(OlDefaultFolders.olFolderDeletedItems)
             If Parent Is deleted Then
-                Parent.Items.Remove(Me)
-                Parent = Nothing
+                Gone()
             Else
                 Move(deleted)
             End If
+        End Sub
+
+        ''' <summary>Takes the mail out of its folder; a mail that is already gone throws, as in Outlook.</summary>
+        Private Sub Gone()
+            If Parent Is Nothing Then Throw New InvalidOperationException("The item has been moved or deleted.")
+            Parent.Items.Remove(Me)
+            Parent = Nothing
         End Sub
     End Class
 End Namespace

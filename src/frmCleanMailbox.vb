@@ -48,7 +48,7 @@ Public Class frmCleanMailbox
             cmbMailboxFolder.DisplayMember = "FolderPath"
         End If
     End Sub
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnSelectFolder.Click
+    Private Sub btnSelectFolder_Click(sender As Object, e As EventArgs) Handles btnSelectFolder.Click
         Dim fbd As New FolderBrowserDialog
         If fbd.ShowDialog = DialogResult.OK Then
             txtPath.Text = fbd.SelectedPath
@@ -111,7 +111,7 @@ Public Class frmCleanMailbox
         Dim selectedFolderCacheItem As FolderCacheItem = DirectCast(cmbMailboxFolder.SelectedItem, FolderCacheItem)
         Return selectedFolderCacheItem
     End Function
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles btnFilterFolders.Click
+    Private Sub btnFilterFolders_Click(sender As Object, e As EventArgs) Handles btnFilterFolders.Click
         Dim searchText As String = InputBox(Lng.LngString("CleanMailbox.FilterPrompt"), "OBTANEX Outlook Addin")
         LoadMailboxFoldersComboBox(searchText)
     End Sub
@@ -190,8 +190,8 @@ Public Class frmCleanMailbox
             Dim outlookNamespace As [NameSpace] = outlookApplication.GetNamespace("mapi")
             outlookNamespace.Logon()
             'počítadlá na posúvanie
-            Dim i As Integer = 0
-            Dim j As Integer = 0
+            Dim skippedItems As Integer = 0
+            Dim processedItems As Integer = 0
             Dim notMailItems As Integer = 0
             Dim errorItems As Integer = 0
             Dim foldersToProcessCount As Integer = foldersToProcess.Count
@@ -245,7 +245,7 @@ Public Class frmCleanMailbox
                                 folderPool.Add(folderToProcess.EntryID)
                             Else
                                 'položka mladšia ako nastavená lhota, ponechávame
-                                i += 1
+                                skippedItems += 1
                             End If
                         Else
                             'položka nie je mailitem, ignorujeme
@@ -275,10 +275,10 @@ Public Class frmCleanMailbox
                 Dim ttl As LanguageItem = New LanguageItem("<total>", entryPool.Count)
                 For c = 0 To entryPool.Count - 1
                     Try
-                        ' j counts only items that completed, so the shown number lags c + 1 after
-                        ' a failure. For example, if item 3 fails, the next item is shown as 3
-                        ' again.
-                        Dim cur As LanguageItem = New LanguageItem("<current>", j + 1)
+                        ' processedItems counts only items that completed, so the shown number lags
+                        ' c + 1 after a failure. For example, if item 3 fails, the next item is shown
+                        ' as 3 again.
+                        Dim cur As LanguageItem = New LanguageItem("<current>", processedItems + 1)
                         Dim langList As List(Of LanguageItem) = New List(Of LanguageItem)
                         langList.Add(ttl)
                         langList.Add(cur)
@@ -289,9 +289,9 @@ Public Class frmCleanMailbox
                         Dim objMailItem As MailItem = outlookNamespace.GetItemFromID(entryid)
                         'ak rbExportAndDelete je zaškrtnuté, uložiť, inak len premiestniť
                         If rbExportAndDelete.Checked Then
-                            ' The file number is also j + 1, so it numbers successful items, not
-                            ' positions in entryPool.
-                            Dim filename As String = FileNameUtils.GetEmailFileName(objMailItem.Subject, j + 1)
+                            ' The file number is also processedItems + 1, so it numbers successful
+                            ' items, not positions in entryPool.
+                            Dim filename As String = FileNameUtils.GetEmailFileName(objMailItem.Subject, processedItems + 1)
                             Dim pathWithFilename As String = exportPath & filename
                             objMailItem.SaveAs(pathWithFilename)
                         End If
@@ -310,7 +310,7 @@ Public Class frmCleanMailbox
                         Else
                             objMailItem.Delete()
                         End If
-                        j += 1
+                        processedItems += 1
                     Catch ex As Exception
                         ' This counter is shared with the collection loop, so the summary's
                         ' <error> covers failures from both phases.
@@ -321,10 +321,10 @@ Public Class frmCleanMailbox
             '======================================================================================================
             'úkon na konci
             '======================================================================================================
-            Dim stepProcessed As LanguageItem = New LanguageItem("<processed>", j)
-            ' i holds only mail kept for being newer than the cutoff. Non-mail items go to
-            ' <notmail>.
-            Dim stepSkipped As LanguageItem = New LanguageItem("<skipped>", i)
+            Dim stepProcessed As LanguageItem = New LanguageItem("<processed>", processedItems)
+            ' skippedItems holds only mail kept for being newer than the cutoff. Non-mail items
+            ' go to <notmail>.
+            Dim stepSkipped As LanguageItem = New LanguageItem("<skipped>", skippedItems)
             Dim stepError As LanguageItem = New LanguageItem("<error>", errorItems)
             Dim stepNotMail As LanguageItem = New LanguageItem("<notmail>", notMailItems)
             Dim listFinal As New List(Of LanguageItem)

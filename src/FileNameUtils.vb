@@ -5,7 +5,6 @@ Public Class FileNameUtils
         ' Each invalid character becomes one dash, so "Re: a/b" turns into "Re- a-b".
         Dim sSafeSubject As String = String.Join("-", subject.Split(System.IO.Path.GetInvalidFileNameChars))
         ' For example, index 3 and subject "Hello" give "3_Hello.msg".
-        Dim sFileName As String = index & "_" & sSafeSubject & ".msg"
-        Return sFileName
+        Return index & "_" & sSafeSubject & ".msg"
     End Function
 End Class

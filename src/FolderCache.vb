@@ -52,7 +52,6 @@ Friend Class FolderCache
 
             Dim ol As Application = New Application
             Dim onspace As [NameSpace] = ol.GetNamespace("mapi")
-            Dim ofolder As MAPIFolder = Nothing
             onspace.Logon()
 
             For Each fld As MAPIFolder In onspace.Session.Folders
@@ -77,7 +76,6 @@ Friend Class FolderCache
         Try
             Dim ol As Application = New Application
             Dim onspace As [NameSpace] = ol.GetNamespace("mapi")
-            Dim ofolder As MAPIFolder = Nothing
             onspace.Logon()
 
             ' Folders are joined in session order, so the same stores in the same order give the
@@ -182,7 +180,6 @@ Friend Class FolderCache
 
             Dim ol As Application = New Application
             Dim onspace As [NameSpace] = ol.GetNamespace("mapi")
-            Dim ofolder As MAPIFolder = Nothing
             onspace.Logon()
 
             ' Loop through all folders in the default profile

@@ -108,8 +108,7 @@ Public Class frmCleanMailbox
     ''' </summary>
     Private Function SelectedMailboxFolder() As FolderCacheItem
         If cmbMailboxFolder.SelectedItem Is Nothing Then Return Nothing
-        Dim selectedFolderCacheItem As FolderCacheItem = DirectCast(cmbMailboxFolder.SelectedItem, FolderCacheItem)
-        Return selectedFolderCacheItem
+        Return DirectCast(cmbMailboxFolder.SelectedItem, FolderCacheItem)
     End Function
     Private Sub btnFilterFolders_Click(sender As Object, e As EventArgs) Handles btnFilterFolders.Click
         Dim searchText As String = InputBox(Lng.LngString("CleanMailbox.FilterPrompt"), "OBTANEX Outlook Addin")

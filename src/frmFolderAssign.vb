@@ -28,26 +28,26 @@ Public Class frmFolderAssign
         ' license
         If TLLIntegration.IsLicensed Then
             Dim liLicensedFor As New LanguageItem("<licensed_for>", TLLIntegration.tlli.MyLicense.OwnerName)
-            lblLicensedFor.Text = lng.LngString("FormAssign.LicensedFor", liLicensedFor)
+            lblLicensedFor.Text = Lng.LngString("FormAssign.LicensedFor", liLicensedFor)
         End If
         ' title
-        Me.Text = lng.LngString("FormAssign.Title")
+        Me.Text = Lng.LngString("FormAssign.Title")
         'Searchbox label
-        Label1.Text = lng.LngString("FormAssign.SearchLabel")
-        RadioButton1.Text = lng.LngString("FormAssign.MoveRadio")
-        RadioButton2.Text = lng.LngString("FormAssign.CopyRadio")
-        Button1.Text = lng.LngString("FormAssign.AssignButton")
+        Label1.Text = Lng.LngString("FormAssign.SearchLabel")
+        RadioButton1.Text = Lng.LngString("FormAssign.MoveRadio")
+        RadioButton2.Text = Lng.LngString("FormAssign.CopyRadio")
+        Button1.Text = Lng.LngString("FormAssign.AssignButton")
         'Linklabels
-        Label2.Text = lng.LngString("FormAssign.DeleteSearchHistory")
+        Label2.Text = Lng.LngString("FormAssign.DeleteSearchHistory")
         ' FolderCacheUpdateComplete restores this text with the same key, so keep both keys
         ' identical.
-        Label4.Text = lng.LngString("FormAsign.RefreshDirectories")
+        Label4.Text = Lng.LngString("FormAsign.RefreshDirectories")
         'search in path checkbox
-        CheckBox1.Text = lng.LngString("FormAssign.SearchInPath")
+        CheckBox1.Text = Lng.LngString("FormAssign.SearchInPath")
         'columnheaders
-        ColumnHeader1.Text = lng.LngString("FormAssign.ColumnHeader1")
-        ColumnHeader2.Text = lng.LngString("FormAssign.ColumnHeader2")
-        ColumnHeader3.Text = lng.LngString("FormAssign.ColumnHeader3")
+        ColumnHeader1.Text = Lng.LngString("FormAssign.ColumnHeader1")
+        ColumnHeader2.Text = Lng.LngString("FormAssign.ColumnHeader2")
+        ColumnHeader3.Text = Lng.LngString("FormAssign.ColumnHeader3")
     End Sub
 
     Private Sub frmFolderAssign_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -67,15 +67,15 @@ Public Class frmFolderAssign
         ' Title and button text come in three variants: 1 mail, 2 to 4 mails, and 5 or more.
         If SelectedMails.Count >= 5 Then
             'popisek strimky a tlačíka zatřídit pokud zpravu vice nez 4
-            Me.Text = lng.LngString("FormAssign.Title5", itmList)
-            Button1.Text = lng.LngString("FormAssign.AssignButton2")
+            Me.Text = Lng.LngString("FormAssign.Title5", itmList)
+            Button1.Text = Lng.LngString("FormAssign.AssignButton2")
         Else
             If SelectedMails.Count > 1 Then
-                Me.Text = lng.LngString("FormAssign.Title24", itmList)
-                Button1.Text = lng.LngString("FormAssign.AssignButton2")
+                Me.Text = Lng.LngString("FormAssign.Title24", itmList)
+                Button1.Text = Lng.LngString("FormAssign.AssignButton2")
             Else
-                Me.Text = lng.LngString("FormAssign.Title1", itmList)
-                Button1.Text = lng.LngString("FormAssign.AssignButton1")
+                Me.Text = Lng.LngString("FormAssign.Title1", itmList)
+                Button1.Text = Lng.LngString("FormAssign.AssignButton1")
             End If
         End If
         'kopirovat nebo prenist nastaveni 
@@ -109,7 +109,7 @@ Public Class frmFolderAssign
         While FolderCache.BuildInProgress
             If FolderCache.BuildInProgress Then
                 Dim itmProgress As New LanguageItem("<progress>", FolderCache.TotalFolders)
-                Label3.Text = lng.LngString("FormAssign.Indexing", itmProgress)
+                Label3.Text = Lng.LngString("FormAssign.Indexing", itmProgress)
             End If
             System.Threading.Thread.Sleep(1000)
         End While
@@ -136,7 +136,7 @@ Public Class frmFolderAssign
             ItemsBackup.Add(itm)
         Next
         Dim itmListed As New LanguageItem("<total_folders>", lv1.Items.Count)
-        Label3.Text = lng.LngString("FormAssign.TotalFolders", itmListed)
+        Label3.Text = Lng.LngString("FormAssign.TotalFolders", itmListed)
         ' Re-applies any search text typed before the load finished.
         If TextBox1.Text <> "" Then FilterListView()
         lv1.EndUpdate()
@@ -163,7 +163,7 @@ Public Class frmFolderAssign
         Dim itmFound As New List(Of LanguageItem)
         itmFound.Add(New LanguageItem("<found_dirs>", lv1.Items.Count))
         itmFound.Add(New LanguageItem("<total_dirs>", ItemsBackup.Count))
-        Label3.Text = lng.LngString("FormAssign.FilteredInfo", itmFound)
+        Label3.Text = Lng.LngString("FormAssign.FilteredInfo", itmFound)
         IsNowFiltering = False
     End Sub
 
@@ -193,7 +193,7 @@ Public Class frmFolderAssign
             ' When unlicensed and over the trial limit, nothing is moved. The button and cursor
             ' are restored before leaving.
             If TLLIntegration.IsLicensed = False And TLLIntegration.IsOverTrialLimit Then
-                MsgBox(lng.LngString("FormAssign.TrialExpired"), MsgBoxStyle.Critical)
+                MsgBox(Lng.LngString("FormAssign.TrialExpired"), MsgBoxStyle.Critical)
                 Button1.Enabled = True
                 Me.UseWaitCursor = False
                 Return
@@ -254,7 +254,7 @@ Public Class frmFolderAssign
 
     Private Sub Label2_Click(sender As Object, e As EventArgs) Handles Label2.Click
         TLLIntegration.tlli.AsyncSendUsageInfo("AssignForm.ClearHistory")
-        Dim msgres As DialogResult = MsgBox(lng.LngString("FormAssign.ConfirmHistoryDelete"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
+        Dim msgres As DialogResult = MsgBox(Lng.LngString("FormAssign.ConfirmHistoryDelete"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
         If msgres = DialogResult.Yes Then
             TLLIntegration.tlli.AsyncSendUsageInfo("AssignForm.ClearHistoryConfirmed")
             SearchHistory.ClearHistory()
@@ -263,7 +263,7 @@ Public Class frmFolderAssign
     End Sub
     Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label4.Click
         TLLIntegration.tlli.AsyncSendUsageInfo("AssignForm.RefreshDirs")
-        Me.Label4.Text = lng.LngString("FormAssign.RefreshingDirsIndex")
+        Me.Label4.Text = Lng.LngString("FormAssign.RefreshingDirsIndex")
         ' Stays disabled until the cache reports completion and the reload re-enables controls.
         Me.Label4.Enabled = False
         FolderCache.AsyncUpdateFolderCache()
@@ -294,7 +294,7 @@ Public Class frmFolderAssign
     ''' </summary>
     Private Sub FolderCacheUpdateComplete()
         AsyncLoadFolders()
-        Label4.Text = lng.LngString("FormAsign.RefreshDirectories")
+        Label4.Text = Lng.LngString("FormAsign.RefreshDirectories")
     End Sub
     Private Sub FolderCacheUpdateProgress(progress As String)
         Label4.Text = progress

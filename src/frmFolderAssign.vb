@@ -325,6 +325,4 @@ Public Class frmFolderAssign
         TLLIntegration.tlli.AsyncSendUsageInfo("AssignForm.CopyMessage")
     End Sub
 
-    Private Delegate Sub MethodInvoker()
-
 End Class

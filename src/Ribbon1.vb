@@ -88,7 +88,7 @@ Public Class Ribbon1
 
             Dim tAssignForm As New frmFolderAssign
             tAssignForm.SelectedMails = tSelectedMails
-            tAssignForm.TextBox1.Text = Prefilter
+            tAssignForm.cmbSearch.Text = Prefilter
             tAssignForm.Show()
             LoadLastSearches()
         Else

@@ -33,7 +33,7 @@ Partial Class frmFolderAssign
         Me.RadioButton2 = New System.Windows.Forms.RadioButton()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.tmrFilter = New System.Windows.Forms.Timer(Me.components)
-        Me.TextBox1 = New System.Windows.Forms.ComboBox()
+        Me.cmbSearch = New System.Windows.Forms.ComboBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.lblLicensedFor = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -121,15 +121,15 @@ Partial Class frmFolderAssign
         '
         Me.tmrFilter.Interval = 250
         '
-        'TextBox1
+        'cmbSearch
         '
-        Me.TextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.cmbSearch.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.FormattingEnabled = True
-        Me.TextBox1.Location = New System.Drawing.Point(14, 29)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(728, 33)
-        Me.TextBox1.TabIndex = 0
+        Me.cmbSearch.FormattingEnabled = True
+        Me.cmbSearch.Location = New System.Drawing.Point(14, 29)
+        Me.cmbSearch.Name = "cmbSearch"
+        Me.cmbSearch.Size = New System.Drawing.Size(728, 33)
+        Me.cmbSearch.TabIndex = 0
         '
         'Label2
         '
@@ -198,7 +198,7 @@ Partial Class frmFolderAssign
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.lblLicensedFor)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.cmbSearch)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.RadioButton2)
         Me.Controls.Add(Me.RadioButton1)
@@ -224,7 +224,7 @@ Partial Class frmFolderAssign
     Friend WithEvents Button1 As Button
     Friend WithEvents ColumnHeader3 As ColumnHeader
     Friend WithEvents tmrFilter As Timer
-    Friend WithEvents TextBox1 As ComboBox
+    Friend WithEvents cmbSearch As ComboBox
     Friend WithEvents Label2 As Label
     Friend WithEvents lblLicensedFor As Label
     Friend WithEvents Label3 As Label

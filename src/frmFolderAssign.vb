@@ -85,9 +85,9 @@ Public Class frmFolderAssign
             RadioButton1.Checked = True
         End If
         CheckBox1.Checked = My.Settings.SearchInPath
-        TextBox1.Items.Clear()
+        cmbSearch.Items.Clear()
         For Each str As String In SearchHistory.SearchList
-            TextBox1.Items.Add(str)
+            cmbSearch.Items.Add(str)
         Next
     End Sub
 
@@ -138,13 +138,13 @@ Public Class frmFolderAssign
         Dim itmListed As New LanguageItem("<total_folders>", lv1.Items.Count)
         Label3.Text = Lng.LngString("FormAssign.TotalFolders", itmListed)
         ' Re-applies any search text typed before the load finished.
-        If TextBox1.Text <> "" Then FilterListView()
+        If cmbSearch.Text <> "" Then FilterListView()
         lv1.EndUpdate()
         EnableControls(True)
     End Sub
     Private Sub FilterListView()
         IsNowFiltering = True
-        Dim sSearch As String = TextBox1.Text.ToLower
+        Dim sSearch As String = cmbSearch.Text.ToLower
         lv1.Items.Clear()
         If ItemsBackup.Count > 0 Then
             For i As Integer = 0 To ItemsBackup.Count - 1
@@ -152,7 +152,7 @@ Public Class frmFolderAssign
                 ' An item is shown if the search is empty or its name contains the text. With
                 ' SearchInPath it is also shown if column 3 (the path) contains it. The match
                 ' ignores case: "inb" matches "Inbox".
-                If Not (Not itm.Text.ToLower.Contains(sSearch) AndAlso Not itm.SubItems(0).Text.ToLower.Contains(sSearch) AndAlso Not String.IsNullOrEmpty(TextBox1.Text)) OrElse (My.Settings.SearchInPath AndAlso itm.SubItems(2).Text.ToLower.Contains(sSearch)) Then
+                If Not (Not itm.Text.ToLower.Contains(sSearch) AndAlso Not itm.SubItems(0).Text.ToLower.Contains(sSearch) AndAlso Not String.IsNullOrEmpty(cmbSearch.Text)) OrElse (My.Settings.SearchInPath AndAlso itm.SubItems(2).Text.ToLower.Contains(sSearch)) Then
                     lv1.Items.Add(itm)
                 End If
             Next
@@ -228,7 +228,7 @@ Public Class frmFolderAssign
             My.Settings.Save()
             ' The search text enters the history only after a successful filing; the ribbon is
             ' then refreshed to list it.
-            SearchHistory.AddItem(TextBox1.Text)
+            SearchHistory.AddItem(cmbSearch.Text)
             ThisAddIn.mainribbon.LoadLastSearches()
             Me.DialogResult = DialogResult.OK
 
@@ -244,7 +244,7 @@ Public Class frmFolderAssign
 #End Region
 
 #Region "Menu labels"
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
+    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles cmbSearch.TextChanged
         If blnLoadingFolders Then
             Exit Sub
         End If
@@ -258,7 +258,7 @@ Public Class frmFolderAssign
         If msgres = DialogResult.Yes Then
             TLLIntegration.tlli.AsyncSendUsageInfo("AssignForm.ClearHistoryConfirmed")
             SearchHistory.ClearHistory()
-            TextBox1.Items.Clear()
+            cmbSearch.Items.Clear()
         End If
     End Sub
     Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label4.Click
@@ -274,7 +274,7 @@ Public Class frmFolderAssign
         Button1.Enabled = enabled
         Label4.Enabled = enabled
         Label2.Enabled = enabled
-        TextBox1.Enabled = enabled
+        cmbSearch.Enabled = enabled
         RadioButton1.Enabled = enabled
         RadioButton2.Enabled = enabled
         Me.UseWaitCursor = Not enabled
@@ -286,7 +286,7 @@ Public Class frmFolderAssign
     End Sub
 
     Private Sub SetSearchFocus()
-        TextBox1.Focus()
+        cmbSearch.Focus()
     End Sub
 #Region "UpdateCache"
     ''' <summary>

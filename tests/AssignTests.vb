@@ -10,7 +10,7 @@ Public Class AssignTests
     End Function
 
     Private Shared Sub Search(dialog As frmFolderAssign, text As String, expectedFolders As Integer)
-        dialog.TextBox1.Text = text
+        dialog.cmbSearch.Text = text
         PumpUntil(Function() dialog.lv1.Items.Count = expectedFolders)
     End Sub
 
@@ -85,7 +85,7 @@ Public Class AssignTests
         SelectMails(MailsIn("Inbox").Take(1))
         Dim first = OpenAssignDialog(ribbon, ribbon.Button1)
         Dim dialog = OpenAssignDialog(ribbon, ribbon.Button4)
-        Assert.Equal("beta", dialog.TextBox1.Text)
+        Assert.Equal("beta", dialog.cmbSearch.Text)
         PumpUntil(Function() dialog.lv1.Items.Count = 1)
         Assert.Equal("Beta", dialog.lv1.Items(0).Text)
         Assert.Equal(6, first.lv1.Items.Count)
@@ -117,12 +117,12 @@ Public Class AssignTests
         Dim ribbon = StartAddIn(Mailbox())
         SelectMails(MailsIn("Inbox").Take(1))
         Dim dialog = OpenAssignDialog(ribbon, ribbon.Button1)
-        Assert.Equal(1, dialog.TextBox1.Items.Count)
+        Assert.Equal(1, dialog.cmbSearch.Items.Count)
         Dim confirm = AnswerMessageBox("Yes")
         ClickOn(dialog.Label2)
         Assert.Equal("Do you really want to delete the search history?", Await(confirm))
         Assert.Empty(SearchHistory.SearchList)
-        Assert.Equal(0, dialog.TextBox1.Items.Count)
+        Assert.Equal(0, dialog.cmbSearch.Items.Count)
         dialog.Close()
     End Sub
 

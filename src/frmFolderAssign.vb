@@ -130,7 +130,7 @@ Public Class frmFolderAssign
         ' because the cached ones may already belong to the list of another dialog.
         lv1.BeginUpdate()
         Dim arrNewItems() As ListViewItem = FolderCache.ListViewItems.ToArray
-        If Not arrNewItems Is Nothing AndAlso arrNewItems.Length > 0 Then lv1.Items.AddRange(arrNewItems.Select(Function(itm) CType(itm.Clone, ListViewItem)).ToArray)
+        If Not arrNewItems Is Nothing AndAlso arrNewItems.Length > 0 Then lv1.Items.AddRange(arrNewItems.Select(Function(itm) New ListViewItem(itm.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(subItem) subItem.Text).ToArray)).ToArray)
         lv1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
         For Each itm As ListViewItem In lv1.Items
             ItemsBackup.Add(itm)
